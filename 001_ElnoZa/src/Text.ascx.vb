@@ -1,0 +1,31 @@
+Imports System.Web.DynamicData
+Imports Catalyst.Web.DynamicData
+
+Namespace ElnoZa
+Partial Class Text
+    Inherits EqualsFilterUserControlBase
+
+    ''' <summary>
+    ''' The raw text box contents form the filter value.
+    ''' </summary>
+    Public Overrides Property Value() As String
+        Get
+            Return TextBox1.Text
+        End Get
+        Set(ByVal value As String)
+            TextBox1.Text = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Specifies the filter UI type
+    ''' </summary>
+    Public Overrides ReadOnly Property ValueType() As TypeCode
+        Get
+            ' Follows the bound column's type rather than assuming String.
+            Return Column.TypeCode
+        End Get
+    End Property
+
+End Class
+End Namespace
