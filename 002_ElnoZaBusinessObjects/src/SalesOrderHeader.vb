@@ -1,4 +1,4 @@
-Namespace ElnoZa.BusinessObjects
+Namespace Global.ElnoZa.BusinessObjects
 	''' <summary>
 	''' Maps one row of SalesLT.SalesOrderHeader. Every setter skips equal values, and otherwise
 	''' raises PropertyChanging before the field is written and PropertyChanged after it, so a

@@ -1,4 +1,4 @@
-Namespace ElnoZa.BusinessObjects
+Namespace Global.ElnoZa.BusinessObjects
 	''' <summary>
 	''' Maps one row of SalesLT.Customer. It uses the same change and notification rules as
 	''' SalesOrderHeader.
