@@ -13,7 +13,7 @@ namespace ElnoZa {
     public static void RegisterRoutes(RouteCollection routes) {
       MetaModel model = new MetaModel();
       // Every table in the context is scaffolded.
-      model.RegisterContext(typeof(ElnoZaDataContext), new ContextConfiguration() { ScaffoldAllTables = true });
+      Stubs.DynamicDataModel.RegisterContext(model, typeof(ElnoZaDataContext), new ContextConfiguration() { ScaffoldAllTables = true });
 
       // The constraint must match the whole action, so "Products/List.aspx" routes and
       // "Products/Delete.aspx" does not.
