@@ -68,7 +68,9 @@ namespace Catalyst.Tests
             // The constructor needs a designer host; the host hands in the designer, so none is built.
             var actionList = (UpgradeDataSourceDesignerActionList)FormatterServices.GetUninitializedObject(typeof(UpgradeDataSourceDesignerActionList));
             var source = new LinqDataSource { ID = "LinqDataSource1", ContextTypeName = "ElnoZa.BusinessObjects.ElnoZaDataContext",
-                                              TableName = "Products", Where = "ListPrice > 10", EnableUpdate = true, Page = new Page() };
+                                              TableName = "Products", Where = "ListPrice > 10", EnableUpdate = true,
+                                              // new Page() would switch Mono to its web configuration for the rest of the run.
+                                              Page = (Page)FormatterServices.GetUninitializedObject(typeof(Page)) };
             var destination = new DynamicLinqDataSource();
 
             actionList.CopyProperties(source, destination);

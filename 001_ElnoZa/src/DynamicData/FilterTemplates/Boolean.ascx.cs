@@ -5,8 +5,8 @@ using Catalyst.Web.DynamicData;
 namespace ElnoZa.DynamicData.FilterTemplates {
   public partial class Boolean : EqualsFilterUserControlBase {
     public override string Value {
-      // An unchecked box gives "False", so the value is never empty.
-      get { return CheckBox1.Checked.ToString(); }
+      // An unchecked box is empty, so the list shows every row until the box is checked.
+      get { return CheckBox1.Checked ? bool.TrueString : ""; }
       set {
         bool val;
         // Text that is not "True" or "False" leaves the box as it was.

@@ -5,9 +5,9 @@ using Catalyst.Web.DynamicData;
 namespace ElnoZa.DynamicData.FilterTemplates {
   public partial class DateTime_Range : RangeFilterUserControlBase {
     public override string MinValue {
-      // With no date picked, this returns DateTime.MinValue as text. A setter value that fails to
-      // parse keeps the old date.
-      get { return cMin.SelectedDate.ToString(); }
+      // With no date picked, the bound is empty. A setter value that fails to parse keeps the old
+      // date.
+      get { return cMin.SelectedDate == System.DateTime.MinValue ? "" : cMin.SelectedDate.ToString(); }
       set {
         System.DateTime dt;
         if (System.DateTime.TryParse(value, out dt)) {
@@ -17,7 +17,7 @@ namespace ElnoZa.DynamicData.FilterTemplates {
     }
 
     public override string MaxValue {
-      get { return cMax.SelectedDate.ToString(); }
+      get { return cMax.SelectedDate == System.DateTime.MinValue ? "" : cMax.SelectedDate.ToString(); }
       set {
         System.DateTime dt;
         if (System.DateTime.TryParse(value, out dt)) {
