@@ -55,7 +55,12 @@ namespace Catalyst.Web.DynamicData
                 }
             }
             query = _queryable.Where(query, parameters);
-            if (!String.IsNullOrEmpty(Where)) {
+            if (AutoGenerateWhereClause) {
+                // As LinqDataSource does: the rows whose property equals each where parameter that has a value.
+                query = _queryable.Where(query, whereValues.Where(value => value.Value != null)
+                    .Select(value => EqualsParameter(value.Key, query.ElementType.GetProperty(value.Key).PropertyType, value.Value)).ToList());
+            }
+            else if (!String.IsNullOrEmpty(Where)) {
                 // Dynamic LINQ takes a dictionary's keys as named values, written as in the string.
                 query = _queryable.Where(query, Where, whereValues.ToDictionary(value => "@" + value.Key, value => value.Value));
             }
@@ -130,11 +135,16 @@ namespace Catalyst.Web.DynamicData
             var parameters = new List<IDynamicExpressionParameter>();
             foreach (MetaDataMember member in context.Mapping.GetMetaType(table.ElementType).IdentityMembers) {
                 object value = keys.Contains(member.Name) ? keys[member.Name] : oldValues[member.Name];
-                parameters.Add(new EqualsExpressionParameter {
-                    Name = member.Name, ValueType = Type.GetTypeCode(member.Type), Value = Convert.ToString(value, CultureInfo.CurrentCulture)
-                });
+                parameters.Add(EqualsParameter(member.Name, member.Type, value));
             }
             return _queryable.Where(table, parameters).Cast<object>().Single();
+        }
+
+        private static IDynamicExpressionParameter EqualsParameter(string name, Type type, object value)
+        {
+            return new EqualsExpressionParameter {
+                Name = name, ValueType = Type.GetTypeCode(Nullable.GetUnderlyingType(type) ?? type), Value = Convert.ToString(value, CultureInfo.CurrentCulture)
+            };
         }
 
         /// <summary>
