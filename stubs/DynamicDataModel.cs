@@ -1,7 +1,9 @@
 // Stand-in for Mono's LINQ to SQL model provider of ASP.NET Dynamic Data, which fills only each
 // column's Name and Nullable (no ColumnType, keys or relationship columns) and names tables after the
 // database table. This provider reads the same LINQ to SQL mapping through the public
-// DataModelProvider API, and sets MetaForeignKeyColumn.ParentTable, which Mono never sets.
+// DataModelProvider API, and sets MetaForeignKeyColumn.ParentTable and ForeignKeyNames, which Mono
+// never sets, and MetaColumn.TypeCode, which Mono makes Object for every type but the numbers and
+// strings (DateTime and Boolean among them).
 // On .NET the application would call model.RegisterContext(contextType, configuration) instead.
 using System;
 using System.Collections.ObjectModel;
@@ -20,11 +22,18 @@ namespace Stubs
         {
             model.RegisterContext(new LinqToSqlDataModelProvider(contextType), configuration);
             var parentTable = typeof(MetaForeignKeyColumn).GetProperty("ParentTable");
+            var foreignKeyNames = typeof(MetaForeignKeyColumn).GetProperty("ForeignKeyNames");
+            var typeCode = typeof(MetaColumn).GetProperty("TypeCode");
             foreach (var table in model.Tables)
             {
+                foreach (var column in table.Columns)
+                {
+                    typeCode.SetValue(column, Type.GetTypeCode(column.ColumnType), null);
+                }
                 foreach (var column in table.Columns.OfType<MetaForeignKeyColumn>())
                 {
                     parentTable.SetValue(column, model.GetTable(column.Provider.Association.ToTable.Name, contextType), null);
+                    foreignKeyNames.SetValue(column, column.Provider.Association.ForeignKeyNames, null);
                 }
             }
         }
@@ -113,7 +122,8 @@ namespace Stubs
                 // Nullable columns report their underlying type, so that MetaColumn.TypeCode is the
                 // value's type code rather than Object.
                 ColumnType = System.Nullable.GetUnderlyingType(member.Type) ?? member.Type;
-                Nullable = member.CanBeNull;
+                // An association is nullable when its foreign key is.
+                Nullable = member.IsAssociation ? member.Association.IsNullable : member.CanBeNull;
                 IsPrimaryKey = member.IsPrimaryKey;
                 IsGenerated = member.IsDbGenerated;
                 IsSortable = !member.IsAssociation && member.Type != typeof(Binary);
