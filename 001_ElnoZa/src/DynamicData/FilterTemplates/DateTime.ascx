@@ -1,0 +1,2 @@
+<%@ Control Language="C#" Inherits="ElnoZa.DynamicData.FilterTemplates.DateTime" %>
+<asp:Calendar ID="Calendar1" runat="server" />
