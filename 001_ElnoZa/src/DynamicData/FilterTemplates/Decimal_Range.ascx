@@ -2,4 +2,3 @@
 <asp:TextBox ID="tbMin" runat="server" />
 <asp:RegularExpressionValidator ID="RegularExpressionValidator1" runat="server" ControlToValidate="tbMin" />
 <asp:TextBox ID="tbMax" runat="server" />
-<asp:RegularExpressionValidator ID="RegularExpressionValidator2" runat="server" ControlToValidate="tbMax" ValidationExpression="-?(\d+\.?\d*|\.\d+)" ErrorMessage="Must be a number." />
