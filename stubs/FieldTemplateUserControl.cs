@@ -38,7 +38,14 @@ namespace Stubs
 
         protected new string ChildrenPath
         {
-            get { return ChildrenColumn.ChildTable.ListActionPath; }
+            // The child table's List path with the row's key values under the child's foreign key names.
+            get
+            {
+                var foreignKey = (MetaForeignKeyColumn)ChildrenColumn.ColumnInOtherTable;
+                var values = ChildrenColumn.Provider.Association.ForeignKeyNames.Select(name => DataBinder.GetPropertyValue(Row, name));
+                return ChildrenColumn.ChildTable.ListActionPath + "?" + String.Join("&",
+                    foreignKey.ForeignKeyNames.Zip(values, (name, value) => name + "=" + HttpUtility.UrlEncode(Convert.ToString(value))));
+            }
         }
 
         // The row's foreign key values, comma separated, as the drop-down's values are.

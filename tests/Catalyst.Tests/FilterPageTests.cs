@@ -183,5 +183,15 @@ namespace Catalyst.Tests
             Assert.Equal(new[] { "Mountain-100 Black, 42" }, page.Listed(Products));
             Assert.Contains("value=\"Mountain\"", page.Html);
         }
+
+        [Fact]
+        public void AChildrenLinkListsTheRowsChildrenAndTheFiltersNarrowThem()
+        {
+            string link = Regex.Match(Get("/ProductCategories/Details.aspx?ProductCategoryID=5").Html, "href=\"([^\"]*)\">View Products<").Groups[1].Value;
+            Page page = Get(WebUtility.HtmlDecode(link));
+            Assert.Equal(new[] { "Road-150 Red, 44", "Road-150 Red, 62" }, page.Listed(Products));
+            page = Post(page.Set("FilterRepeater$ctl00$DynamicFilter$FilterTemplate$TextBox1", "44"), "FilterButton");
+            Assert.Equal(new[] { "Road-150 Red, 44" }, page.Listed(Products));
+        }
     }
 }

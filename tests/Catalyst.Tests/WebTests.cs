@@ -1,10 +1,11 @@
 using System.Net;
+using System.Text.RegularExpressions;
 using Xunit;
 
 namespace Catalyst.Tests
 {
     /// <summary>
-    /// Jobs 1, 2, 3 and 5 on the running site, through the page templates; the edit page's job is
+    /// The start page, and jobs 1, 2, 3 and 5 on the running site, through the page templates; the edit page's job is
     /// ElnoZa.Tests' EditPageTests.
     /// </summary>
     public class WebTests : IClassFixture<WebSite>
@@ -25,6 +26,15 @@ namespace Catalyst.Tests
             Assert.Contains(">Bottles and Cages<", html);
             Assert.Contains("href=\"/Products/Details.aspx?ProductID=6\"", html);
             Assert.Contains("href=\"/Products/Edit.aspx?ProductID=6\"", html);
+        }
+
+        [Fact]
+        public void TheStartPageLinksEveryTableToItsList()
+        {
+            string html = _site.Get("/").Html;
+
+            Assert.Equal(10, Regex.Matches(html, "<li><a href=\"/[A-Za-z]+/List.aspx\">").Count);
+            Assert.Contains("<a href=\"/SalesOrderHeaders/List.aspx\">SalesOrderHeaders</a>", html);
         }
 
         [Fact]

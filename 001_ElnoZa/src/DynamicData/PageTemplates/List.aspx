@@ -13,6 +13,16 @@
     Title = table.DisplayName;
     InsertHyperLink.NavigateUrl = table.GetActionPath(PageAction.Insert);
   }
+
+  // The rows whose foreign keys equal the query string's values, as a children link gives them
+  // (the filters read their own values from it, e.g. Name=Mountain for part of a name).
+  protected void GridDataSource_Selecting(object sender, LinqDataSourceSelectEventArgs e) {
+    foreach (MetaColumn column in table.Columns) {
+      if (column.IsForeignKeyComponent && Request.QueryString[column.Name] != null) {
+        e.WhereParameters[column.Name] = Request.QueryString[column.Name];
+      }
+    }
+  }
 </script>
 <asp:Content ID="Content1" ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
   <stubs:DynamicDataManager ID="DynamicDataManager1" runat="server" />
@@ -37,6 +47,6 @@
       </asp:TemplateField>
     </Columns>
   </asp:GridView>
-  <asp:DynamicLinqDataSource ID="GridDataSource" runat="server" />
+  <asp:DynamicLinqDataSource ID="GridDataSource" runat="server" OnSelecting="GridDataSource_Selecting" />
   <p><asp:HyperLink ID="InsertHyperLink" runat="server" Text="Insert new item" /></p>
 </asp:Content>
