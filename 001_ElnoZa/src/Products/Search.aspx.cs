@@ -7,7 +7,7 @@ using Catalyst.Web.DynamicData;
 
 namespace ElnoZa.Products {
   public partial class Search : System.Web.UI.Page {
-    protected void Page_Load(object sender, EventArgs e) {
+    protected void Page_Init(object sender, EventArgs e) {
       DynamicDataManager1.RegisterControl(GridView1);
     }
 
