@@ -33,10 +33,17 @@ namespace Catalyst.Web.DynamicData.Design
 
             _webApplication = GetService(typeof(IWebApplication)) as IWebApplication;
 
-            // The template step may show a dialog. It throws when the project has no DynamicData
-            // folder, and then the reference step below is not reached.
+            // The template step may show a dialog. When it fails, for instance in a project with no
+            // DynamicData folder, its message is shown and the reference step below still runs.
             AddAssemblyToConfigFile();
-            AddDefaultTempaltesToProject();
+            try
+            {
+                AddDefaultTempaltesToProject();
+            }
+            catch (Exception ex)
+            {
+                MessageBox.Show(ex.Message);
+            }
             AddReferences();
         }
 
