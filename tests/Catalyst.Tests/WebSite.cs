@@ -12,7 +12,7 @@ using System.Threading;
 namespace Catalyst.Tests
 {
     /// <summary>
-    /// The web application started through 001_ElnoZa/start on free ports, on a database made anew
+    /// The web application started through ElnoZa/start on free ports, on a database made anew
     /// from App_Data/ElnoZa.sql, and stopped (the start script's process group) when disposed.
     /// Fetches pages and posts their forms back as a browser does.
     /// </summary>
@@ -25,14 +25,14 @@ namespace Catalyst.Tests
         public WebSite()
         {
             string main = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../..");
-            File.Delete(Path.Combine(main, "001_ElnoZa/src/App_Data/ElnoZa.db"));
+            File.Delete(Path.Combine(main, "ElnoZa/src/App_Data/ElnoZa.db"));
             var listeners = new[] { new TcpListener(IPAddress.Loopback, 0), new TcpListener(IPAddress.Loopback, 0) };
             Array.ForEach(listeners, listener => listener.Start());
             int[] ports = listeners.Select(listener => ((IPEndPoint)listener.LocalEndpoint).Port).ToArray();
             Array.ForEach(listeners, listener => listener.Stop());
             Url = "http://127.0.0.1:" + ports[0];
             // setsid: the script leads a process group of its own, with nginx and the FastCGI server.
-            _start = Process.Start(new ProcessStartInfo("setsid", $"{main}/001_ElnoZa/start {ports[0]} {ports[1]}") { UseShellExecute = false });
+            _start = Process.Start(new ProcessStartInfo("setsid", $"{main}/ElnoZa/start {ports[0]} {ports[1]}") { UseShellExecute = false });
             for (DateTime end = DateTime.Now.AddMinutes(5); ; Thread.Sleep(1000)) {
                 try {
                     if (Get("/Products/List.aspx").Status == HttpStatusCode.OK) break;

@@ -10,7 +10,7 @@ Public Class BusinessObjectsTests
 	Friend Shared Function FreshDatabase() As ElnoZaDataContext
 		Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
 		IO.Directory.CreateDirectory(folder)
-		Dim script = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../001_ElnoZa/src/App_Data/ElnoZa.sql")
+		Dim script = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../ElnoZa/src/App_Data/ElnoZa.sql")
 		Using sqlite = Process.Start(New ProcessStartInfo("sqlite3", $"""{folder}/ElnoZa.db"" "".read '{script}'""") With {.UseShellExecute = False})
 			sqlite.WaitForExit()
 		End Using
