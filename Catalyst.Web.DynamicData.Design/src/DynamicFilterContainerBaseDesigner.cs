@@ -38,7 +38,7 @@ namespace Catalyst.Web.DynamicData.Design
             AddAssemblyToConfigFile();
             try
             {
-                AddDefaultTempaltesToProject();
+                AddDefaultTemplatesToProject();
             }
             catch (Exception ex)
             {
@@ -53,7 +53,7 @@ namespace Catalyst.Web.DynamicData.Design
             configFile.AddAssembly();
         }
 
-        private void AddDefaultTempaltesToProject()
+        private void AddDefaultTemplatesToProject()
         {
             var templateCreator = FilterTemplateCreator.GetTemplateCreator(_project);
 
@@ -61,11 +61,9 @@ namespace Catalyst.Web.DynamicData.Design
             // templates are never overwritten.
             if (!templateCreator.FiltersExist)
             {
-                var warning = DialogResult.Yes == MessageBox.Show("Would you like to create the default filter tempaltes?",
-                                                                  "Create Templates?",
-                                                                  MessageBoxButtons.YesNo);
-
-                if (warning)
+                if (DialogResult.Yes == MessageBox.Show("Would you like to create the default filter tempaltes?",
+                                                        "Create Templates?",
+                                                        MessageBoxButtons.YesNo))
                 {
                     templateCreator.CreateDefaultFilters();
                 }

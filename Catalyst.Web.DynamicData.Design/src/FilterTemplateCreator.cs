@@ -27,8 +27,8 @@ namespace Catalyst.Web.DynamicData.Design
         {
             return new Dictionary<string, Func<Project, FilterTemplateCreator>>
                        {
-                           {"{B5E9BD34-6D3E-4B5D-925E-8A43B79820B4}", p => new CSharpFilterTemplateCreator(p)},
-                           {"{B5E9BD33-6D3E-4B5D-925E-8A43B79820B4}", p => new VisualBasicFilterTemplateCreator(p)}
+                           {CodeModelLanguageConstants.vsCMLanguageCSharp, p => new CSharpFilterTemplateCreator(p)},
+                           {CodeModelLanguageConstants.vsCMLanguageVB, p => new VisualBasicFilterTemplateCreator(p)}
                        };
         }
 
@@ -105,7 +105,7 @@ namespace Catalyst.Web.DynamicData.Design
         {
             // The copy must come first, because ReplaceNamespace searches the FilterTemplates
             // folder that only the copy creates.
-            CopyTemplateFiles(DynamicDataFolder, GetDefaultFilterTempaltesPath());
+            CopyTemplateFiles(DynamicDataFolder, GetDefaultFilterTemplatesPath());
             ReplaceNamespace();
         }
 
@@ -118,7 +118,7 @@ namespace Catalyst.Web.DynamicData.Design
         {
             // Uses the IDE's Find and Replace over files on disk, replacing case-sensitive,
             // whole-word literal matches of the placeholder.
-            var find = ((_DTE)Project.DTE).Find;
+            var find = Project.DTE.Find;
             find.Action = vsFindAction.vsFindActionReplaceAll;
             find.Backwards = false;
             find.FindWhat = parameterName;
@@ -136,7 +136,7 @@ namespace Catalyst.Web.DynamicData.Design
             find.Execute();
         }
 
-        protected string GetDefaultFilterTempaltesPath()
+        protected string GetDefaultFilterTemplatesPath()
         {
             string programFilesFolderPath = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles);
             // Example: with Program Files at C:\Program Files, the C# creator gives C:\Program

@@ -39,8 +39,7 @@ namespace Catalyst.Web.DynamicData.Design
 
         private string GetAssemblyFullName()
         {
-            Assembly dataSource = Assembly.GetAssembly(typeof(DynamicFilterControl));
-            return dataSource.FullName;
+            return Assembly.GetAssembly(typeof(DynamicFilterControl)).FullName;
         }
     }
 }
