@@ -8,8 +8,9 @@ using Xunit;
 namespace Catalyst.Tests
 {
     /// <summary>
-    /// Jobs 6 to 9 on the running site: each test fills in filters and posts the form back as a
-    /// browser does (view state, event validation, the controls' unique names), then reads the grid.
+    /// The filtering pages and the filter templates on the running site: each test fills in filters
+    /// and posts the form back as a browser does (view state, event validation, the controls' unique
+    /// names), then reads the grid.
     /// </summary>
     public class FilterPageTests : IClassFixture<WebSite>
     {

@@ -5,8 +5,8 @@ using Xunit;
 namespace Catalyst.Tests
 {
     /// <summary>
-    /// The start page, and jobs 1, 2, 3 and 5 on the running site, through the page templates; the edit page's job is
-    /// ElnoZa.Tests' EditPageTests.
+    /// The start page, the routes and the List, Details and Insert page templates on the running site;
+    /// the Edit page template is ElnoZa.Tests' EditPageTests.
     /// </summary>
     public class WebTests : IClassFixture<WebSite>
     {

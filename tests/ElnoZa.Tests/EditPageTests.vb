@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 4 on the running site: the edit page template, whose code is ElnoZa.Edit.
+''' The edit page template on the running site, whose code is ElnoZa.Edit.
 ''' </summary>
 Public Class EditPageTests
 	Implements IClassFixture(Of Catalyst.Tests.WebSite)
